@@ -4,6 +4,7 @@ Public Class Parser
     Public Function SubstituteEnvironmentVariables(text As String) As String
         Dim iStart As Integer
         Dim iEnd As Integer
+        Dim iNext As Integer
         If text Is Nothing Then
             Return text
 
@@ -14,9 +15,9 @@ Public Class Parser
         cUnicodePercentage = Char.ConvertFromUtf32(37)
 
         Do
-            ' Each pass searches from the start again, so percent signs inside values already
+            ' Each pass searches on after the last value, so no percent signs inside values already
             ' substituted are scanned again.
-            iStart = resulttext.IndexOf(cUnicodePercentage, 0, resulttext.Length)
+            iStart = resulttext.IndexOf(cUnicodePercentage, iNext, resulttext.Length - iNext)
             If iStart = -1 Then
                 Return resulttext
 
@@ -41,9 +42,10 @@ Public Class Parser
 
             End If
 
-            ' Replaces every occurrence of this placeholder at once. "%%" gives an empty name, so
+            ' Replaces this placeholder only. "%%" gives an empty name, so
             ' both signs are removed.
-            resulttext = resulttext.Replace(cUnicodePercentage & envvar & cUnicodePercentage, envvalue)
+            resulttext = resulttext.Remove(iStart, iEnd - iStart + 1).Insert(iStart, envvalue)
+            iNext = iStart + envvalue.Length
 
         Loop
 

@@ -30,10 +30,10 @@ Public Class ParserTests
     End Sub
 
     <Fact>
-    Public Sub SubstitutesPlaceholdersInsideValues()
-        Environment.SetEnvironmentVariable("EVP_TEST_OUTER", "<%EVP_TEST_INNER%>")
-        Environment.SetEnvironmentVariable("EVP_TEST_INNER", "x")
-        Assert.Equal("<x>", target.SubstituteEnvironmentVariables("%EVP_TEST_OUTER%"))
+    Public Sub KeepsPercentSignsInsideValues()
+        Environment.SetEnvironmentVariable("EVP_TEST_PERCENT", "50%")
+        Environment.SetEnvironmentVariable("EVP_TEST_SECOND", "two")
+        Assert.Equal("50% and two", target.SubstituteEnvironmentVariables("%EVP_TEST_PERCENT% and %EVP_TEST_SECOND%"))
     End Sub
 
 End Class
