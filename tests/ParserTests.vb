@@ -6,7 +6,9 @@ Public Class ParserTests
     Public Sub SubstitutesEachPlaceholder()
         Environment.SetEnvironmentVariable("EVP_TEST_FIRST", "one")
         Environment.SetEnvironmentVariable("EVP_TEST_SECOND", "two")
+        Environment.SetEnvironmentVariable("EVP_TEST_PERCENT", "50%")
         Assert.Equal("one and two", target.SubstituteEnvironmentVariables("%EVP_TEST_FIRST% and %EVP_TEST_SECOND%"))
+        Assert.Equal("50% and two", target.SubstituteEnvironmentVariables("%EVP_TEST_PERCENT% and %EVP_TEST_SECOND%"))
     End Sub
 
     <Fact>
@@ -27,13 +29,6 @@ Public Class ParserTests
     <Fact>
     Public Sub RemovesDoublePercent()
         Assert.Equal("ab", target.SubstituteEnvironmentVariables("a%%b"))
-    End Sub
-
-    <Fact>
-    Public Sub KeepsPercentSignsInsideValues()
-        Environment.SetEnvironmentVariable("EVP_TEST_PERCENT", "50%")
-        Environment.SetEnvironmentVariable("EVP_TEST_SECOND", "two")
-        Assert.Equal("50% and two", target.SubstituteEnvironmentVariables("%EVP_TEST_PERCENT% and %EVP_TEST_SECOND%"))
     End Sub
 
 End Class
